@@ -30,7 +30,7 @@ Public Class IntraSellContext
 
         ' Reads the field set by the constructor, so each context connects with the string it was
         ' created with.
-        optionsBuilder.UseMySQL(_connectionString)
+        optionsBuilder.UseMySql(_connectionString, ServerVersion.AutoDetect(_connectionString))
 
     End Sub
 

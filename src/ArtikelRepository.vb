@@ -6,7 +6,7 @@ Imports Microsoft.EntityFrameworkCore
 ''' <summary>
 ''' Item-Repository
 ''' </summary>
-Module ArtikelRepository
+Public Module ArtikelRepository
     Public Function LadeArtikel(ByVal context As IntraSellContext, ByVal ArtNr As Integer) As Artikel
         ' Category and sets are loaded too; an unknown number gives Nothing.
         Dim artikel = context.Artikeln _

@@ -24,6 +24,7 @@ Public Module VorgangRepository
                        Where p.Nummer = nummer AndAlso p.Typ.Equals(typ) Select p).FirstOrDefault
 
         If vorgang IsNot Nothing Then
+            vorgang.Dokumente = LadeVorgangDokumente(context, typ, nummer).ToList
         End If
 
         Return vorgang

@@ -1,5 +1,3 @@
-Imports Newtonsoft.Json
-
 ''' <summary>
 ''' Shows a caller's use of the library: loads Vorgaenge and Artikel from the database that
 ''' INTRASELL_CONNECTION names and prints them.

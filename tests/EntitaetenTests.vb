@@ -1,6 +1,3 @@
-Imports System.Drawing
-Imports Newtonsoft.Json
-
 Public Class EntitaetenTests
 
     <Fact>

@@ -1,5 +1,3 @@
-Imports Microsoft.EntityFrameworkCore
-
 Public Class VorgangRepositoryTests
 
     Private Shared Function NeuerVorgang(typ As String, nummer As Integer, kunde As String) As Vorgang

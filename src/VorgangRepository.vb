@@ -14,9 +14,9 @@ Public Module VorgangRepository
                                                   .Include(Of Adresse)(Function(i) i.Kunde) _
                                                   .ThenInclude(Of List(Of AdresseSettings))(Function(k) k.Settings) _
                                                   .Include(Of Adresse)(Function(i) i.Kunde) _
-                                                  .ThenInclude(Of Land)(Function(va) va.Land) _
+                                                  .ThenInclude(Of Land)(Function(k) k.Land) _
                                                   .Include(Of AdresseWeitere)(Function(i) i.Lieferadresse) _
-                                                  .ThenInclude(Of Land)(Function(va) va.Land) _
+                                                  .ThenInclude(Of Land)(Function(l) l.Land) _
                                                   .Include(Of List(Of VorgangArtikel))(Function(i) i.Positionen) _
                                                   .ThenInclude(Of Artikel)(Function(va) va.Artikel) _
                                                   .ThenInclude(Of ArtikelKategorie)(Function(k) k.Kategorie) _

@@ -44,14 +44,12 @@ Public Module VorgangRepository
     ''' and Eigenschaften are not loaded.
     ''' </summary>
     Public Function ListVorgang(ByVal context As IntraSellContext) As IQueryable(Of Vorgang)
-        Dim vorgang = From p In context.Vorgaenge.Include(Of Mitarbeiter)(Function(i) i.Mitarbeiter) _
+        Return From p In context.Vorgaenge.Include(Of Mitarbeiter)(Function(i) i.Mitarbeiter) _
                                                   .Include(Of Adresse)(Function(i) i.Kunde) _
                                                   .Include(Of List(Of VorgangArtikel))(Function(i) i.Positionen) _
                                                   .ThenInclude(Of Artikel)(Function(va) va.Artikel) _
                                                   .ThenInclude(Of ArtikelKategorie)(Function(k) k.Kategorie) _
                       Select p
-
-        Return vorgang
     End Function
 
 End Module

@@ -9,8 +9,8 @@ Imports System.ComponentModel.DataAnnotations.Schema
 Public Class Vorgang
 
     ''' <summary>
-    ''' Composite key: Nummer, Typ and KundNr together identify a Vorgang, so one Nummer may recur
-    ''' under another Typ or customer.
+    ''' The key attributes also mark KundNr, but IntraSellContext sets the key to Nummer and Typ
+    ''' alone, so one Nummer may recur under another Typ only.
     ''' </summary>
     <Key()>
     <Column(Order:=1)>
